@@ -209,7 +209,7 @@ ReadEnd:
     End Sub
 
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub TextChangeA(ByVal Data As String)
