@@ -18,11 +18,11 @@ Public Class JobTests
         Directory.Delete(Root, True)
     End Sub
 
-    ''' <summary>Makes a file of n bytes of "A" under Root.</summary>
-    Private Function MakeFile(ByVal name As String, Optional ByVal n As Integer = 10000) As String
+    ''' <summary>Makes a file of 10000 bytes of "A" under Root.</summary>
+    Private Function MakeFile(ByVal name As String) As String
         Dim f As String = Path.Combine(Root, name)
         Directory.CreateDirectory(Path.GetDirectoryName(f))
-        File.WriteAllBytes(f, Enumerable.Repeat(CByte(65), n).ToArray())
+        File.WriteAllBytes(f, Enumerable.Repeat(CByte(65), 10000).ToArray())
         Return f
     End Function
 
