@@ -190,7 +190,7 @@ Public Class FrmMain
                     End If
 
                     If Setting(3) = "1" Then
-                        EraseFolder(Buf(F1))
+                        Terr = IIf(EraseFolder(Buf(F1)), Terr, Terr + 1)
                     End If
                 End If
             Next
@@ -203,7 +203,11 @@ ReadEnd:
             Exit Sub
         Catch ex As Exception
             Dim B1 As ChangeText = New ChangeText(AddressOf EndRu)
-            Invoke(B1, "Err")
+            ' The form may be closed already, and then this Invoke fails too.
+            Try
+                Invoke(B1, "Err")
+            Catch ex2 As Exception
+            End Try
             Exit Sub
         End Try
     End Sub
@@ -226,10 +230,11 @@ ReadEnd:
         '終了動作
         Label1.Text = ""
         Label2.Text = ""
-        ' An empty Data means the loop ended. Any other value means an exception was caught.
+        ' An empty Data means the loop ended, at its end (Sdf) or by abort. Any other value means an
+        ' exception was caught.
         If Data = "" Then
             If Terr = 0 Then
-                Label3.Text = "正常終了"
+                Label3.Text = IIf(Sdf, "正常終了", "中断しました")
             Else
                 Label3.Text = Terr.ToString & "件のエラーがありました"
                 ' The form starts minimized and stays off the taskbar, so it is restored to show

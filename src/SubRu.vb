@@ -149,7 +149,7 @@ Module SubRu
             Return False
         End Try
     End Function
-    Public Sub EraseFolder(ByVal DoPath As String)
+    Public Function EraseFolder(ByVal DoPath As String) As Boolean
 
         Try
             Dim findfol As New ArrayList
@@ -175,8 +175,9 @@ Module SubRu
 
                 If Not EndF Then Exit Do
             Loop
+            Return True
         Catch ex As Exception
-
+            Return False
         End Try
-    End Sub
+    End Function
 End Module
