@@ -59,14 +59,13 @@ Module SubRu
             FileS.Close()
 
             Dim finfo As New IO.FileInfo(FileA)
-            Dim dir As Object = finfo.DirectoryName, n As Long, tar2 As String
+            Dim dir As String = finfo.DirectoryName, newPath As String
             ' Draws random names until one is free in the same folder, so the move never replaces
             ' an existing file.
             Do
-                tar2 = Path.Combine(dir, Path.GetRandomFileName())
-                n = n + 1
-            Loop While File.Exists(tar2)
-            finfo.MoveTo(tar2)
+                newPath = Path.Combine(dir, Path.GetRandomFileName())
+            Loop While File.Exists(newPath)
+            finfo.MoveTo(newPath)
             ' With TestFlg set, the renamed file is kept.
             If Not TestFlg Then finfo.Delete()
 
@@ -93,12 +92,11 @@ Module SubRu
             FileS.Close()
 
             Dim finfo As New IO.FileInfo(FileA)
-            Dim dir As Object = finfo.DirectoryName, n As Long, tar2 As String
+            Dim dir As String = finfo.DirectoryName, newPath As String
             Do
-                tar2 = Path.Combine(dir, Path.GetRandomFileName())
-                n = n + 1
-            Loop While File.Exists(tar2)
-            finfo.MoveTo(tar2)
+                newPath = Path.Combine(dir, Path.GetRandomFileName())
+            Loop While File.Exists(newPath)
+            finfo.MoveTo(newPath)
             If Not TestFlg Then finfo.Delete()
 
             Return True
