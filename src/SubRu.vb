@@ -157,7 +157,7 @@ Module SubRu
             ' deleted.
             Do
                 findfol.Clear()
-                Dim EndF As Boolean = False
+                Dim Deleted As Boolean = False
 
                 GetSubFolder(DoPath, findfol)
                 Dim files As String()
@@ -167,11 +167,11 @@ Module SubRu
                     fols = System.IO.Directory.GetDirectories(findfol.Item(i))
                     If files.Length = 0 And fols.Length = 0 Then
                         IO.Directory.Delete(findfol.Item(i))
-                        EndF = True
+                        Deleted = True
                     End If
                 Next
 
-                If Not EndF Then Exit Do
+                If Not Deleted Then Exit Do
             Loop
             Return True
         Catch ex As Exception
