@@ -112,7 +112,7 @@ Module SubRu
             Return False
         End Try
     End Function
-    Public Function LoadData(ByVal FileName As String) As Object
+    Public Function LoadData(ByVal FileName As String) As Boolean
 
         Try
             If Not File.Exists(FileName) Then Call Application.Exit()
