@@ -133,13 +133,13 @@ Public Class FrmMain
 
     Private Sub EraseDoWork()
         Try
-            Dim MyFlder As New ArrayList
+            Dim MyFolders As New ArrayList
             Dim B1 As ChangeText = New ChangeText(AddressOf TextChangeA)
             Dim B2 As ChangeText = New ChangeText(AddressOf TextChangeB)
             Dim B3 As ChangeText = New ChangeText(AddressOf TextChangeC)
             Dim ED As ChangeText = New ChangeText(AddressOf EndRu)
 
-            Dim Buf = Setting(0).Split(vbTab)
+            Dim Tasks = Setting(0).Split(vbTab)
             Dim F1 As Long
             Dim F2 As Long
             Dim F3 As Long
@@ -149,16 +149,16 @@ Public Class FrmMain
             RunFlg = True
             ' Each tab-separated entry of Setting(0) is one task. An empty entry fails
             ' Directory.Exists and is skipped.
-            For F1 = 0 To Buf.Length - 1
+            For F1 = 0 To Tasks.Length - 1
                 ' Controls belong to the UI thread. Invoke runs the update there and waits for it.
-                Invoke(B3, "タスク:" & (F1 + 1) & "/" & Buf.Length & "処理中")
-                MyFlder.Clear()
-                If IO.Directory.Exists(Buf(F1)) Then
-                    GetSubFolder(Buf(F1), MyFlder)
+                Invoke(B3, "タスク:" & (F1 + 1) & "/" & Tasks.Length & "処理中")
+                MyFolders.Clear()
+                If IO.Directory.Exists(Tasks(F1)) Then
+                    GetSubFolder(Tasks(F1), MyFolders)
                     ' The count includes the top folder itself. For example, 3 subfolders show "1
                     ' / 4".
-                    Invoke(B1, "フォルダ:1 / " & MyFlder.Count + 1 & "処理中")
-                    Dim MyFiles() = IO.Directory.GetFiles(Buf(F1), "*.*")
+                    Invoke(B1, "フォルダ:1 / " & MyFolders.Count + 1 & "処理中")
+                    Dim MyFiles() = IO.Directory.GetFiles(Tasks(F1), "*.*")
                     For F2 = 0 To MyFiles.Length - 1
                         ' A listed file may vanish before its turn, so it is checked again.
                         If IO.File.Exists(MyFiles(F2)) Then
@@ -172,10 +172,10 @@ Public Class FrmMain
                         End If
                     Next
                     If Setting(1) = "1" Then
-                        For F2 = 0 To MyFlder.Count - 1
-                            If IO.Directory.Exists(MyFlder(F2)) Then
-                                Invoke(B1, "フォルダ:" & F2 + 2 & " / " & MyFlder.Count + 1 & "処理中")
-                                Dim MyFiles2() = IO.Directory.GetFiles(MyFlder(F2), "*.*")
+                        For F2 = 0 To MyFolders.Count - 1
+                            If IO.Directory.Exists(MyFolders(F2)) Then
+                                Invoke(B1, "フォルダ:" & F2 + 2 & " / " & MyFolders.Count + 1 & "処理中")
+                                Dim MyFiles2() = IO.Directory.GetFiles(MyFolders(F2), "*.*")
                                 For F3 = 0 To MyFiles2.Length - 1
                                     Invoke(B2, "ファイル:" & (F3 + 1) & "/ " & MyFiles2.Length & "処理中")
                                     If IO.File.Exists(MyFiles2(F3)) Then
@@ -190,7 +190,7 @@ Public Class FrmMain
                     End If
 
                     If Setting(3) = "1" Then
-                        Terr = IIf(EraseFolder(Buf(F1)), Terr, Terr + 1)
+                        Terr = IIf(EraseFolder(Tasks(F1)), Terr, Terr + 1)
                     End If
                 End If
             Next
@@ -202,10 +202,10 @@ ReadEnd:
 
             Exit Sub
         Catch ex As Exception
-            Dim B1 As ChangeText = New ChangeText(AddressOf EndRu)
+            Dim ED As ChangeText = New ChangeText(AddressOf EndRu)
             ' The form may be closed already, and then this Invoke fails too.
             Try
-                Invoke(B1, "Err")
+                Invoke(ED, "Err")
             Catch ex2 As Exception
             End Try
             Exit Sub
